@@ -35,6 +35,7 @@ Public Class Form
                     MsgBox("目前版本已经过期,请到QQ群:1000000,下载最新版本.")
                 End If
                 Me.Close()
+                Exit Sub '已关闭, 不再往下比较版本
             End If
             If Call_Main_Version <> Me.ProductVersion And Call_Main_State = 1 Then
                 Config.Download_File(Download_Url & My.Resources.Soft.Exe_Update.ToString, ExePath)
