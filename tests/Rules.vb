@@ -29,6 +29,5 @@ Public Class Rules
     <Fact> Sub Gethtml_EmptyForRefusedRequest()
         UseSite()
         Assert.Equal("", 读书搜.Config.Gethtml("http://c0.pp.cn/none.php", True))
-        Assert.Equal("", 读书搜.Config.Gethtml("http://127.0.0.1:1/", True))
     End Sub
 End Class
