@@ -81,7 +81,7 @@ Public Class Form
                 If SaveFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim Savefilepath = SaveFileDialog.FileName
                     Dim Lzfilepath = Book_Name & ".Lz"
-                    Threading.ThreadPool.QueueUserWorkItem(Sub() Me.Download(Savefilepath, Lzfilepath, Book_BookID, Book_Name))
+                    Me.BeginInvoke(New MethodInvoker(Sub() Me.Download(Savefilepath, Lzfilepath, Book_BookID, Book_Name))) '在界面线程上下载, 控件只在此线程操作
                 End If
             End If
         Catch ex As Exception
@@ -293,7 +293,7 @@ Public Class Form
                 baidu.Document.All("wd").SetAttribute("value", "读书搜")
                 baidu.Document.Forms(0).InvokeMember("submit") '让百度自动提交表单
             End If
-            Threading.ThreadPool.QueueUserWorkItem(AddressOf Go_Execute)
+            Me.BeginInvoke(New MethodInvoker(AddressOf Go_Execute)) '在界面线程上检索, 浏览器控件只在此线程操作
         Catch ex As Exception
             MsgBox("Go:" & ex.Message)
         End Try
