@@ -333,21 +333,21 @@ Public Class Form
                             Dim Arr_Book_Info = Split(SH_arr(i), "|*|")
                             Dim Book_BookID = Arr_Book_Info(0)
                             Dim Book_Name = Arr_Book_Info(1)
-                            Dim Book_Info = Arr_Book_Info(2)
-                            Dim Book_Author, Book_Zt
+                            Dim Book_Author = Arr_Book_Info(2)
+                            Dim Book_Info, Book_Zt
                             If InStr(Arr_Book_Info(3), "-") > 0 Then
-                                Book_Author = Split(Arr_Book_Info(3), "-")(1)
+                                Book_Info = Split(Arr_Book_Info(3), "-")(1)
                                 Book_Zt = Split(Arr_Book_Info(3), "-")(2)
                             Else
-                                Book_Author = ""
+                                Book_Info = ""
                                 Book_Zt = ""
                             End If
                             Dim Book_Latest = Arr_Book_Info(4)
                             Dim shtml
-                            If Book_Author = "连载" Then '选择来源时需要
-                                shtml = "<tr><td>《<a href=""#"" id=""bookid[" & Book_BookID & "],bookname[" & Book_Name & "],bookauthor[" & Book_Info & "],bookinfo[" & Book_Author & "]"" title=""" & Book_Name & " 最新章节:" & Book_Latest & """>" & Book_Name & "</a>》,作者:" & Book_Info & "</td><td><font color='red'>" & Book_Author & "(" & Book_Zt & ")</font></td></tr>"
+                            If Book_Info = "连载" Then '选择来源时需要
+                                shtml = "<tr><td>《<a href=""#"" id=""bookid[" & Book_BookID & "],bookname[" & Book_Name & "],bookauthor[" & Book_Author & "],bookinfo[" & Book_Info & "]"" title=""" & Book_Name & " 最新章节:" & Book_Latest & """>" & Book_Name & "</a>》,作者:" & Book_Author & "</td><td><font color='red'>" & Book_Info & "(" & Book_Zt & ")</font></td></tr>"
                             Else
-                                shtml = "<tr><td>《<a href=""#"" id=""bookid[" & Book_BookID & "],bookname[" & Book_Name & "],bookauthor[" & Book_Info & "],bookinfo[" & Book_Author & "]"" title=""" & Book_Name & " 全本"">" & Book_Name & "</a>》,作者:" & Book_Info & "</td><td><font color='red'>" & Book_Author & "(" & Book_Zt & ")</font></td></tr>"
+                                shtml = "<tr><td>《<a href=""#"" id=""bookid[" & Book_BookID & "],bookname[" & Book_Name & "],bookauthor[" & Book_Author & "],bookinfo[" & Book_Info & "]"" title=""" & Book_Name & " 全本"">" & Book_Name & "</a>》,作者:" & Book_Author & "</td><td><font color='red'>" & Book_Info & "(" & Book_Zt & ")</font></td></tr>"
                             End If
                             Sh_html = Sh_html & shtml
                             Config.MySleep(1)
