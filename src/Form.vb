@@ -90,16 +90,16 @@ Public Class Form
     End Sub
     Public Sub Download(ByVal Filepath, ByVal Lzfilepath, ByVal Bookid, ByVal Bookname)
         Try
-            Dim IsFirst = "no"
-            Dim folder = 0
+            Dim IsContinue = "no"
+            Dim Start_Page = 0
             If System.IO.File.Exists(Filepath) And System.IO.File.Exists(Lzfilepath) Then '上次下载还没有下载完毕
                 Dim ChoseDownloadRes As New System.Windows.Forms.DialogResult  ' 选择再次下载的结果 
                 ChoseDownloadRes = System.Windows.Forms.MessageBox.Show("选择《是》,继续下载,选择《否》重新下载.", "是否继续上次下载?", System.Windows.Forms.MessageBoxButtons.YesNo)
                 Select Case ChoseDownloadRes
                     Case System.Windows.Forms.DialogResult.Yes  ' 选择下载 
-                        IsFirst = "yes"
+                        IsContinue = "yes"
                         If System.IO.File.ReadAllText(Lzfilepath) <> "" Then
-                            folder = Int(System.IO.File.ReadAllText(Lzfilepath))
+                            Start_Page = Int(System.IO.File.ReadAllText(Lzfilepath))
                         End If
                 End Select
             End If
@@ -138,11 +138,11 @@ Public Class Form
                 If InStr(Chk_Page, "pub_jump") > 0 Then
                     Chk_Page = Config.Reg_replace(Chk_Page, "([\s\S]*?)<div class='indexList' onclick=""pub_jump([\s\S]*?)"" >([\s\S]*?)", "$2|*|<pribetix>" & vbCrLf)
                     Chk_Page = Split(Chk_Page, vbCrLf)
-                    If IsFirst = "yes" Then
-                        If folder > UBound(Chk_Page) - 1 Then
+                    If IsContinue = "yes" Then
+                        If Start_Page > UBound(Chk_Page) - 1 Then
                             log.AppendText(Bookname & ",没有新章节" & vbCrLf)
                         Else
-                            For Page = folder To UBound(Chk_Page) - 1
+                            For Page = Start_Page To UBound(Chk_Page) - 1
                                 If Chk_Thread.Text = "0" Then
                                     Exit Sub
                                 End If
