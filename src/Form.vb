@@ -104,7 +104,6 @@ Public Class Form
                 End Select
             End If
             log.AppendText(Bookname & ",开始采集." & vbCrLf)
-            Dim Sh_html = ""
             Dim m_Page = Config.Gethtml(PP_Url & "i.php?ct=def&ac=show&bid=" & Bookid, True) '章节列表页
             Dim pcname_ = Config.GetBody(m_Page, "来源网站</span></p></div></div>", "转码阅读</div>", False, False) '来源所在整段文本
             Dim m_Sourceid
@@ -221,7 +220,7 @@ Public Class Form
     End Sub
     Public Sub NotifyIcon_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon.MouseDoubleClick
         Try
-            Me.WindowState = IIf(WindowState = "1", "0", "1") '双击系统图标，窗体显示，保证可见性
+            Me.WindowState = IIf(WindowState = FormWindowState.Minimized, FormWindowState.Normal, FormWindowState.Minimized) '双击系统图标，窗体显示，保证可见性
         Catch ex As Exception
             MsgBox("NotifyIcon_MouseDoubleClick:" & ex.Message)
         End Try
@@ -356,7 +355,7 @@ Public Class Form
                     If Len(Sh_html) > 0 Then
                         System.IO.File.WriteAllText(Userpath & "Cache_Show.html", "")
                         System.IO.File.AppendAllText(Userpath & "Cache_Show.html", "<html><head><meta http-equiv=""content-type"" content=""text/html;charset=utf-8""></head><body style=""margin:0""><table style=""font:12px;"">" & Sh_html & "</table></body></html>", System.Text.Encoding.UTF8)
-                        Showhtml.Url = New System.Uri((Userpath & "Cache_Show.html"))
+                        Showhtml.Url = New System.Uri(Userpath & "Cache_Show.html")
                     Else
                         MsgBox("检索结果不存在")
                     End If
